@@ -142,19 +142,22 @@ Module MdlNoteLink
         End If
 
         ' The file is opened in append mode and closed for each line, so it is not held open
-        ' between lines. A write error is swallowed and the line is still shown.
-        Try
-            '追記モード
-            SW = New System.IO.StreamWriter(DataSaveFileName, True, EncText)
-            SW.WriteLine(RecvText)
-            '閉じる
-            SW.Close()
+        ' between lines. A write error is swallowed and the line is still shown. With saving off
+        ' (SavePos 0) the line is only shown.
+        If SavePos = 1 Then
+            Try
+                '追記モード
+                SW = New System.IO.StreamWriter(DataSaveFileName, True, EncText)
+                SW.WriteLine(RecvText)
+                '閉じる
+                SW.Close()
 
 
-        Catch ex As Exception
+            Catch ex As Exception
 
 
-        End Try
+            End Try
+        End If
 
 
         RecvData.Append(RecvText)
