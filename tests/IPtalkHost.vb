@@ -5,7 +5,6 @@
 Friend NotInheritable Class IPtalkHost
     Implements IDisposable
 
-    Public Shared ReadOnly ReaderName As String = Dns.GetHostName()
     Public ReadOnly Join, Member, Leave As UdpClient
     Private ReadOnly Offset As Integer
 
