@@ -78,8 +78,10 @@ Module IPtalkStandIn
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ful")
         Else
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ping")
-            ' NoteLink answers each search on a receiver thread of its own, through shared fields:
-            ' its own search waits for that answer (a second at most), so the two don't overlap.
+            ' NoteLink answers the search through its member socket, which it closes and binds anew
+            ' after answering the member search: a search sent in that gap finds no socket and
+            ' ends NoteLink. So the search waits out a whole second, even when the answer comes
+            ' sooner; the wait lets go of Members, so the answer is still taken meanwhile.
             Threading.Monitor.Wait(Members, 1000)
             Send(Fields(0), 6722, HostAddress & "," & HostName & ",Search," & Group)
         End If
@@ -90,7 +92,6 @@ Module IPtalkStandIn
             AndAlso Not Members.Contains(Fields(0)) Then
             Members.Add(Fields(0))
         End If
-        Threading.Monitor.PulseAll(Members)
     End Sub
 
     Private Sub LeaveReceived(ByVal Fields() As String)
