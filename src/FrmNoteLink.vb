@@ -1533,6 +1533,8 @@ Public Class FrmNoteLink
     Public Sub GroupSet()
         StrSendData = MyIpAddress & "," & MyComName & ",Req," & IPtalkGroup
         SendBytes = EncText.GetBytes(StrSendData)
+        ' A socket may send to the subnet's broadcast address only with broadcast enabled.
+        objUdpSocketBC(IPtalkChannel - 1).EnableBroadcast = True
         objUdpSocketBC(IPtalkChannel - 1).Send(SendBytes, SendBytes.Length, BCIPAddress, 6722 + ((IPtalkChannel - 1) * 100))
         ' This is the counterpart of the False call in Load.
         AnsReSendFlgAllMode(True)
