@@ -472,10 +472,6 @@ Module MdlNoteLink
         '２重送信を防止
         If AnsReSendFlgChk(HostIPAddress) = True Then
 
-            ' The flag is cleared before the ping address is compared, so a search aimed at
-            ' another machine still uses up this host's answer.
-            AnsReSendFlgReSet(HostIPAddress)
-
             StartPos = FocusPos + 1
             FocusPos = InStr(StartPos, ChkText, ",")
 
@@ -486,6 +482,10 @@ Module MdlNoteLink
             End If
 
             If MyIpAddress = PingIPAddress Then
+
+                ' The flag is cleared only by a search aimed at this machine, so one aimed at
+                ' another machine does not use up this host's answer.
+                AnsReSendFlgReSet(HostIPAddress)
 
                 If HostIPAddress.Length > 0 Then
 

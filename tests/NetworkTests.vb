@@ -22,6 +22,8 @@ Public Class NetworkTests
     Public Sub MemberSearchIsAnsweredOnceForEachHost()
         Using Host As New IPtalkHost(), App As New Running()
             Join(App, Host)
+            Host.Send(6718, "127.0.0.2,127.0.0.9,Ping")
+            Assert.Null(IPtalkHost.Receive(Host.Member, 1000))
             Host.Send(6718, "127.0.0.2,127.0.0.1,Ping")
             Assert.Equal(Answer, IPtalkHost.Receive(Host.Member))
             ' Past NoteLink's re-binding of the port after a packet.
