@@ -529,7 +529,7 @@ Public Class FrmNoteLink
 
             ' This has to be set before the Close calls. Closing a UdpClient with a pending
             ' BeginReceive runs its callback, and EndReceive on the closed socket would throw.
-            ' With the flag set, the callbacks return at once and open no new sockets.
+            ' With the flag set, the callbacks return at once and start no new receive.
             CallBackBlockFlg = 1
 
             For Num = 0 To 11
@@ -579,14 +579,8 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        ' Each packet ends with the socket closed and a new one bound to the same port, then
-        ' BeginReceive is called again. This is what keeps the port listening. The new socket
-        ' binds to every local address on that port, not only MyIpAddress.
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
+        ' Each packet ends with BeginReceive on the same socket, which keeps the port listening.
+        ' Packets that come in meanwhile wait in the socket's queue.
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC0, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -607,11 +601,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC1, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -632,11 +621,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC2, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -657,11 +641,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC3, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -682,11 +661,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC4, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -707,11 +681,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC5, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -732,11 +701,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC6, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -757,11 +721,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC7, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -782,11 +741,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC8, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -807,11 +761,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC9, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -832,11 +781,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC10, objUdpSocketBC(Num))
     End Sub
     ''' <summary>
@@ -857,11 +801,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
-        If objUdpSocketBC(Num) IsNot Nothing Then
-            objUdpSocketBC(Num).Close()
-            objUdpSocketBC(Num) = Nothing
-        End If
-        objUdpSocketBC(Num) = New UdpClient(6722 + (Num * 100))
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC11, objUdpSocketBC(Num))
     End Sub
 
@@ -875,7 +814,7 @@ Public Class FrmNoteLink
     ''' <summary>
     ''' Member receiver for channel 1 (index 0, port 6718). A packet whose text ends in "Ful" means
     ''' the group is full and brings up a message. Any other packet goes to MemberSerchAnsSend on
-    ''' this thread. The socket is recycled the same way as in ReceiveCallbackBC0.
+    ''' this thread. The socket listens again the same way as in ReceiveCallbackBC0.
     ''' </summary>
     Public Sub ReceiveCallbackMember0(ByVal AsyncResult As IAsyncResult)
         If CallBackBlockFlg = 1 Then Exit Sub
@@ -898,11 +837,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember0, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -927,11 +861,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember1, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -956,11 +885,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember2, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -985,11 +909,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember3, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1014,11 +933,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember4, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1043,11 +957,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember5, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1072,11 +981,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember6, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1101,11 +1005,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember7, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1130,11 +1029,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember8, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1159,11 +1053,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember9, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1188,11 +1077,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember10, objUdpSocketMember(Num))
     End Sub
     ''' <summary>
@@ -1217,11 +1101,6 @@ Public Class FrmNoteLink
                 MemberSerchAnsSend(RecvText)
             End If
         End If
-        If objUdpSocketMember(Num) IsNot Nothing Then
-            objUdpSocketMember(Num).Close()
-            objUdpSocketMember(Num) = Nothing
-        End If
-        objUdpSocketMember(Num) = New UdpClient(6718 + (Num * 100))
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember11, objUdpSocketMember(Num))
     End Sub
 
@@ -1230,7 +1109,7 @@ Public Class FrmNoteLink
     Public Sub ReceiveCallbackData0(ByVal AsyncResult As IAsyncResult)
         ' Data receiver for channel 1 (index 0, port 6711), which carries the captioning text.
         ' SetText takes no arguments, so the text reaches it only through the shared RecvText
-        ' field. Invoke waits until the UI thread has run SetText before the socket is recycled.
+        ' field. Invoke waits until the UI thread has run SetText before the socket listens again.
         If CallBackBlockFlg = 1 Then Exit Sub
 
         Dim Num As Integer = 0
@@ -1245,11 +1124,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData0, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1270,11 +1144,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData1, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1295,11 +1164,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData2, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1320,11 +1184,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData3, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1345,11 +1204,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData4, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1370,11 +1224,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData5, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1395,11 +1244,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData6, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1420,11 +1264,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData7, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1445,11 +1284,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData8, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1470,11 +1304,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData9, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1495,11 +1324,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData10, objUdpSocketData(Num))
     End Sub
     ''' <summary>
@@ -1520,11 +1344,6 @@ Public Class FrmNoteLink
             RecvText = EncText.GetString(Buffer)
             Me.Invoke(New SetTextDelegate(AddressOf SetText))
         End If
-        If objUdpSocketData(Num) IsNot Nothing Then
-            objUdpSocketData(Num).Close()
-            objUdpSocketData(Num) = Nothing
-        End If
-        objUdpSocketData(Num) = New UdpClient(6711 + (Num * 100))
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData11, objUdpSocketData(Num))
     End Sub
 #End Region

@@ -4,11 +4,10 @@ Public Class CaptionTests
         Return App.OnUi(Function() App.Form.TextBoxRecv.Text)
     End Function
 
-    ''' <summary>Sends the lines one by one, each once NoteLink listens again, and waits for the last.</summary>
+    ''' <summary>Sends the lines back to back, as a host does in a burst, and waits for the last.</summary>
     Private Shared Sub Caption(ByVal App As Running, ByVal Host As IPtalkHost, ParamArray Lines() As String)
         For Each Line In Lines
             Host.Send(6711, Line)
-            Threading.Thread.Sleep(300)
         Next
         Running.WaitFor(Function() Shown(App).Contains(Lines.Last()))
     End Sub

@@ -26,8 +26,6 @@ Public Class NetworkTests
             Assert.Null(IPtalkHost.Receive(Host.Member, 1000))
             Host.Send(6718, "127.0.0.2,127.0.0.1,Ping")
             Assert.Equal(Answer, IPtalkHost.Receive(Host.Member))
-            ' Past NoteLink's re-binding of the port after a packet.
-            Threading.Thread.Sleep(300)
             Host.Send(6718, "127.0.0.2,127.0.0.1,Ping")
             Assert.Null(IPtalkHost.Receive(Host.Member, 1000))
         End Using

@@ -45,8 +45,8 @@ Module IPtalkStandIn
     End Sub
 
     ''' <summary>
-    ''' Receives on a thread of its own. NoteLink binds its ports to every address after each packet,
-    ''' so the socket shares its port (SO_REUSEADDR) and binds the exact address.
+    ''' Receives on a thread of its own. NoteLink binds its leave socket to every address, so the
+    ''' socket shares its port (SO_REUSEADDR) and binds the exact address.
     ''' </summary>
     Private Sub Listen(ByVal Address As String, ByVal Port As Integer, ByVal Received As Action(Of String()))
         Dim Socket As New UdpClient()
@@ -78,10 +78,10 @@ Module IPtalkStandIn
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ful")
         Else
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ping")
-            ' NoteLink answers the search through its member socket, which it closes and binds anew
-            ' after answering the member search: a search sent in that gap finds no socket and
-            ' ends NoteLink. So the search waits out a whole second, even when the answer comes
-            ' sooner; the wait lets go of Members, so the answer is still taken meanwhile.
+            ' NoteLink answers both searches through the same shared fields, on the thread of each
+            ' receiver, so the search comes apart from the member search: it waits out a whole
+            ' second, even when the answer comes sooner; the wait lets go of Members, so the
+            ' answer is still taken meanwhile.
             Threading.Monitor.Wait(Members, 1000)
             Send(Fields(0), 6722, HostAddress & "," & HostName & ",Search," & Group)
         End If
