@@ -576,7 +576,9 @@ Public Class FrmNoteLink
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         ' IPtalkChannel starts at 1 and Num at 0, so channel 1 matches Num 0.
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            ' A local of its own: the shared RecvText carries the data receivers' text to SetText
+            ' on the UI thread, and this thread must not overwrite it.
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         ' Each packet ends with BeginReceive on the same socket, which keeps the port listening.
@@ -598,7 +600,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC1, objUdpSocketBC(Num))
@@ -618,7 +620,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC2, objUdpSocketBC(Num))
@@ -638,7 +640,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC3, objUdpSocketBC(Num))
@@ -658,7 +660,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC4, objUdpSocketBC(Num))
@@ -678,7 +680,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC5, objUdpSocketBC(Num))
@@ -698,7 +700,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC6, objUdpSocketBC(Num))
@@ -718,7 +720,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC7, objUdpSocketBC(Num))
@@ -738,7 +740,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC8, objUdpSocketBC(Num))
@@ -758,7 +760,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC9, objUdpSocketBC(Num))
@@ -778,7 +780,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC10, objUdpSocketBC(Num))
@@ -798,7 +800,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             BCSerchAnsSend(RecvText)
         End If
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC11, objUdpSocketBC(Num))
@@ -828,7 +830,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 ' Invoke is synchronous and the message box is modal. This thread waits until the
                 ' box is closed, and the port is not listened on again until then.
@@ -854,7 +856,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -878,7 +880,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -902,7 +904,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -926,7 +928,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -950,7 +952,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -974,7 +976,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -998,7 +1000,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -1022,7 +1024,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -1046,7 +1048,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -1070,7 +1072,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else
@@ -1094,7 +1096,7 @@ Public Class FrmNoteLink
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
-            RecvText = EncText.GetString(Buffer)
+            Dim RecvText As String = EncText.GetString(Buffer)
             If RecvText.EndsWith("Ful") Then
                 Me.Invoke(New SetTextDelegate(AddressOf FullMessagePut))
             Else

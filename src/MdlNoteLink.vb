@@ -383,6 +383,10 @@ Module MdlNoteLink
         Dim FocusPos As Integer = 0
         Dim StartPos As Integer
         Dim GroupNo As Integer
+        ' Locals of their own: this runs on a receiver's thread, while the UI thread may be sending
+        ' a join request through the shared StrSendData and SendBytes.
+        Dim StrSendData As String
+        Dim SendBytes() As Byte
 
         FocusPos = 0
         StartPos = 1
@@ -456,6 +460,9 @@ Module MdlNoteLink
         Dim FocusPos As Integer
         Dim StartPos As Integer
         Dim PingIPAddress As String = ""
+        ' Locals, as in BCSerchAnsSend.
+        Dim StrSendData As String
+        Dim SendBytes() As Byte
 
         FocusPos = 0
 
