@@ -78,10 +78,8 @@ Module IPtalkStandIn
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ful")
         Else
             Send(Fields(0), 6718, HostAddress & "," & Fields(0) & ",Ping")
-            ' NoteLink answers both searches through the same shared fields, on the thread of each
-            ' receiver, so the search comes apart from the member search: it waits out a whole
-            ' second, even when the answer comes sooner; the wait lets go of Members, so the
-            ' answer is still taken meanwhile.
+            ' The search follows the member search a whole second later, even when the answer
+            ' comes sooner; the wait lets go of Members, so the answer is still taken meanwhile.
             Threading.Monitor.Wait(Members, 1000)
             Send(Fields(0), 6722, HostAddress & "," & HostName & ",Search," & Group)
         End If
