@@ -1586,7 +1586,7 @@ Public Class FrmNoteLink
         End If
     End Sub
 
-    Private Sub TextBoxSavePos_TextChanged(sender As Object, e As System.EventArgs) Handles TextBoxSavePath.TextChanged
+    Private Sub TextBoxSavePath_TextChanged(sender As Object, e As System.EventArgs) Handles TextBoxSavePath.TextChanged
         TmpSavePath = TextBoxSavePath.Text.ToString
     End Sub
 
