@@ -62,7 +62,7 @@ Public Class FrmNoteLink
 
         ' A saved font that is not in the installed list falls back to ＭＳ ゴシック.
         If Array.IndexOf(ArrFontName, FontName) < 0 Then
-            FontName = "ＭＳ ゴシック"
+            FontName = DEFAULT_FONT
         End If
 
         ' Callbacks do work only while this is 0. FormClosing sets it to 1 before it closes the
@@ -75,7 +75,7 @@ Public Class FrmNoteLink
             ' "設定なし" is the stored value for no folder chosen. It is replaced by the Documents
             ' folder and written back to the settings. A folder that no longer exists only brings
             ' up a warning, and SavePath is left as it is.
-            If SavePath = "設定なし" Then
+            If SavePath = DEFAULT_STR Then
                 SavePath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal)
                 My.Settings.SavePath = SavePath
             Else
@@ -118,7 +118,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         ' Throws a SocketException if the address and port are already held.
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         ' Each index has its own callback because the callback fixes its Num inside. A copied
@@ -132,7 +132,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC1, objUdpSocketBC(Num))
         '_________________________________________
@@ -142,7 +142,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC2, objUdpSocketBC(Num))
         '_________________________________________
@@ -152,7 +152,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC3, objUdpSocketBC(Num))
         '_________________________________________
@@ -162,7 +162,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC4, objUdpSocketBC(Num))
         '_________________________________________
@@ -172,7 +172,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC5, objUdpSocketBC(Num))
         '_________________________________________
@@ -182,7 +182,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC6, objUdpSocketBC(Num))
         '_________________________________________
@@ -192,7 +192,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC7, objUdpSocketBC(Num))
         '_________________________________________
@@ -202,7 +202,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC8, objUdpSocketBC(Num))
         '_________________________________________
@@ -212,7 +212,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC9, objUdpSocketBC(Num))
         '_________________________________________
@@ -222,7 +222,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC10, objUdpSocketBC(Num))
         '_________________________________________
@@ -232,7 +232,7 @@ Public Class FrmNoteLink
             objUdpSocketBC(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
         objUdpSocketBC(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketBC(Num).BeginReceive(AddressOf ReceiveCallbackBC11, objUdpSocketBC(Num))
 
@@ -244,7 +244,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember0, objUdpSocketMember(Num))
         '_________________________________________
@@ -254,7 +254,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember1, objUdpSocketMember(Num))
         '_________________________________________
@@ -264,7 +264,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember2, objUdpSocketMember(Num))
         '_________________________________________
@@ -274,7 +274,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember3, objUdpSocketMember(Num))
         '_________________________________________
@@ -284,7 +284,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember4, objUdpSocketMember(Num))
         '_________________________________________
@@ -294,7 +294,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember5, objUdpSocketMember(Num))
         '_________________________________________
@@ -304,7 +304,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember6, objUdpSocketMember(Num))
         '_________________________________________
@@ -314,7 +314,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember7, objUdpSocketMember(Num))
         '_________________________________________
@@ -324,7 +324,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember8, objUdpSocketMember(Num))
         '_________________________________________
@@ -334,7 +334,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember9, objUdpSocketMember(Num))
         '_________________________________________
@@ -344,7 +344,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember10, objUdpSocketMember(Num))
         '_________________________________________
@@ -354,7 +354,7 @@ Public Class FrmNoteLink
             objUdpSocketMember(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
         objUdpSocketMember(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketMember(Num).BeginReceive(AddressOf ReceiveCallbackMember11, objUdpSocketMember(Num))
 
@@ -367,7 +367,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData0, objUdpSocketData(Num))
         '_________________________________________
@@ -377,7 +377,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData1, objUdpSocketData(Num))
         '_________________________________________
@@ -387,7 +387,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData2, objUdpSocketData(Num))
         '_________________________________________
@@ -397,7 +397,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData3, objUdpSocketData(Num))
         '_________________________________________
@@ -407,7 +407,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData4, objUdpSocketData(Num))
         '_________________________________________
@@ -417,7 +417,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData5, objUdpSocketData(Num))
         '_________________________________________
@@ -427,7 +427,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData6, objUdpSocketData(Num))
         '_________________________________________
@@ -437,7 +437,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData7, objUdpSocketData(Num))
         '_________________________________________
@@ -447,7 +447,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData8, objUdpSocketData(Num))
         '_________________________________________
@@ -457,7 +457,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData9, objUdpSocketData(Num))
         '_________________________________________
@@ -467,7 +467,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData10, objUdpSocketData(Num))
         '_________________________________________
@@ -477,7 +477,7 @@ Public Class FrmNoteLink
             objUdpSocketData(Num) = Nothing
         End If
         '_________________________________________
-        LocalEndPoint = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        LocalEndPoint = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
         objUdpSocketData(Num) = New UdpClient(LocalEndPoint)
         objUdpSocketData(Num).BeginReceive(AddressOf ReceiveCallbackData11, objUdpSocketData(Num))
 
@@ -570,7 +570,7 @@ Public Class FrmNoteLink
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
         ' The end point passed to EndReceive only supplies the address family. EndReceive replaces
         ' it with the sender's address and port.
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         ' Throws if the socket was closed while CallBackBlockFlg was still 0.
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
@@ -596,7 +596,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -616,7 +616,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -636,7 +636,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -656,7 +656,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -676,7 +676,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -696,7 +696,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -716,7 +716,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -736,7 +736,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -756,7 +756,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -776,7 +776,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -796,7 +796,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, 6722 + (Num * 100))
+        IPtalkEndPointBC(Num) = New IPEndPoint(LocalIpAddress, PORT_BC + (Num * 100))
 
         Buffer = objUdpSocketBC(Num).EndReceive(AsyncResult, IPtalkEndPointBC(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -826,7 +826,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -852,7 +852,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -876,7 +876,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -900,7 +900,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -924,7 +924,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -948,7 +948,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -972,7 +972,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -996,7 +996,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1020,7 +1020,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1044,7 +1044,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1068,7 +1068,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1092,7 +1092,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, 6718 + (Num * 100))
+        IPtalkEndPointMember(Num) = New IPEndPoint(LocalIpAddress, PORT_MEM + (Num * 100))
 
         Buffer = objUdpSocketMember(Num).EndReceive(AsyncResult, IPtalkEndPointMember(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1119,7 +1119,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1139,7 +1139,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1159,7 +1159,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1179,7 +1179,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1199,7 +1199,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1219,7 +1219,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1239,7 +1239,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1259,7 +1259,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1279,7 +1279,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1299,7 +1299,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1319,7 +1319,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1339,7 +1339,7 @@ Public Class FrmNoteLink
         Dim Buffer() As Byte
 
         LocalIpAddress = System.Net.IPAddress.Parse(MyIpAddress)
-        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, 6711 + (Num * 100))
+        IPtalkEndPointData(Num) = New IPEndPoint(LocalIpAddress, PORT_DATA + (Num * 100))
 
         Buffer = objUdpSocketData(Num).EndReceive(AsyncResult, IPtalkEndPointData(Num))
         If (IPtalkChannel - 1) = Num Then
@@ -1356,7 +1356,7 @@ Public Class FrmNoteLink
         SendBytes = EncText.GetBytes(StrSendData)
         ' A socket may send to the subnet's broadcast address only with broadcast enabled.
         objUdpSocketBC(IPtalkChannel - 1).EnableBroadcast = True
-        objUdpSocketBC(IPtalkChannel - 1).Send(SendBytes, SendBytes.Length, BCIPAddress, 6722 + ((IPtalkChannel - 1) * 100))
+        objUdpSocketBC(IPtalkChannel - 1).Send(SendBytes, SendBytes.Length, BCIPAddress, PORT_BC + ((IPtalkChannel - 1) * 100))
         ' This is the counterpart of the False call in Load.
         AnsReSendFlgAllMode(True)
     End Sub
@@ -1729,7 +1729,7 @@ Public Class FrmNoteLink
     End Sub
 
     Private Sub TitleTextSet()
-        Me.Text = "ノートリンク バージョン 1.50"
+        Me.Text = "ノートリンク バージョン " & VERSION_NO
         ' Reads the group and channel from My.Settings, not the fields: group 3 and channel 3 give
         ' " (C班 3チャンネル)".
         Me.Text = Me.Text & " (" & Chr(64 + My.Settings.IPtalkGroup) & "班 " & My.Settings.IPtalkChannel & "チャンネル)"
